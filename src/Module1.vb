@@ -651,13 +651,13 @@ Module Module1
 
         Try
             Form6.PictureBox1.Visible = False
-            ' AutoSize makes the box take the picture's own size, which is how its pixel width and
-            ' height are read.
+            ' The picture's own pixel width and height are read from the Image: Mono does not
+            ' AutoSize a hidden box.
             Form6.PictureBox1.SizeMode = PictureBoxSizeMode.AutoSize
             Form6.PictureBox1.Image = Drawing.Image.FromFile(FichierSource)
 
-            largeurimage = Form6.PictureBox1.Width
-            hauteurimage = Form6.PictureBox1.Height
+            largeurimage = Form6.PictureBox1.Image.Width
+            hauteurimage = Form6.PictureBox1.Image.Height
 
             newlargeurimage = 320
 
@@ -878,9 +878,10 @@ Module Module1
     End Sub
 
     Public Function Good_DIR(ByVal ipath As String) As String
-        If ipath.EndsWith("\") = False Then
-            ' "C:\Pics" becomes "C:\Pics\". A path already ending in "\" is returned unchanged.
-            Return ipath & "\"
+        If ipath.EndsWith(IO.Path.DirectorySeparatorChar) = False Then
+            ' "C:\Pics" becomes "C:\Pics\" ("/pics/" off Windows). A path already ending in the
+            ' separator is returned unchanged.
+            Return ipath & IO.Path.DirectorySeparatorChar
         Else
             Return ipath
         End If

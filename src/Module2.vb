@@ -12,9 +12,9 @@ Module Module2
         Try
             Dim taille As Int32
             Dim t As New System.Text.StringBuilder(32768)
-            ' A missing key or file gives an empty string, since the default passed is Nothing.
+            ' A missing key or file gives an empty string, the default passed.
             ' Values longer than the 32768-character buffer are cut short.
-            taille = GetPrivateProfileString(Entete, Variable, chaine, t, 32768, fichier)
+            taille = GetPrivateProfileString(Entete, Variable, "", t, 32768, fichier)
             lireINI = t.ToString
         Catch
             ' Only reached if the API call throws, and then Nothing is returned rather than an

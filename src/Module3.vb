@@ -111,7 +111,7 @@ Module Module3
     ''' The gradient runs from gray80 at the top to black at the bottom.
     ''' </summary>
     Public Sub Masque_Special(ByVal W As Integer, ByVal H As Integer)
-        image_convert("-size " & W & "x" & H & " gradient:gray80-black " & ControlChars.Quote & Repertoire_utilisateur & "MASK_special.jpg")
+        image_convert("-size " & W & "x" & H & " gradient:gray80-black " & ControlChars.Quote & Repertoire_utilisateur & "MASK_special.jpg" & ControlChars.Quote)
     End Sub
 
     Public Sub Masque_blanc(ByVal W As Integer, ByVal H As Integer)
@@ -530,10 +530,10 @@ Module Module3
                 Param_title_ini(Choice_Title)
                 create_image_title_std(Path.GetFileNameWithoutExtension(image_source))
 
-                image_composite(ControlChars.Quote & Source_path & ControlChars.Quote & " " & ControlChars.Quote & Masque_def & ControlChars.Quote & " -gravity center " & ControlChars.Quote & Destination_path)
-                image_composite(ControlChars.Quote & Fond_filtre & ControlChars.Quote & " -gravity SouthWest " & ControlChars.Quote & Destination_path & ControlChars.Quote & " " & ControlChars.Quote & Destination_path)
+                image_composite(ControlChars.Quote & Source_path & ControlChars.Quote & " " & ControlChars.Quote & Masque_def & ControlChars.Quote & " -gravity center " & ControlChars.Quote & Destination_path & ControlChars.Quote)
+                image_composite(ControlChars.Quote & Fond_filtre & ControlChars.Quote & " -gravity SouthWest " & ControlChars.Quote & Destination_path & ControlChars.Quote & " " & ControlChars.Quote & Destination_path & ControlChars.Quote)
             Else
-                image_composite(ControlChars.Quote & Source_path & ControlChars.Quote & " " & ControlChars.Quote & Masque_def & ControlChars.Quote & " -gravity center " & ControlChars.Quote & Destination_path)
+                image_composite(ControlChars.Quote & Source_path & ControlChars.Quote & " " & ControlChars.Quote & Masque_def & ControlChars.Quote & " -gravity center " & ControlChars.Quote & Destination_path & ControlChars.Quote)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)

@@ -275,10 +275,12 @@ Public Class Form2
             ' still missing, nothing opens.
             If IO.File.Exists(IniFileName) Then
 
-                ' The .ini is opened through its file association. Close releases the handle
+                ' The .ini is opened through its file association by cmd's start, as Mono's shell
+                ' execute opens nothing. Close releases the handle
                 ' without waiting, so list_font runs before any edit is made.
                 str_Process = New System.Diagnostics.Process()
-                str_Process.StartInfo.FileName = IniFileName
+                str_Process.StartInfo.FileName = "cmd"
+                str_Process.StartInfo.Arguments = "/c start """" """ & IniFileName & """"
 
                 str_Process.Start()
                 str_Process.Close()

@@ -482,7 +482,9 @@ Public Class Form3
         Try
             Dim Montre As New Process
             Montre.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            Montre.StartInfo.FileName = "http://www.help-site.example/blog/"
+            ' Through cmd's start, as Mono's shell execute opens nothing.
+            Montre.StartInfo.FileName = "cmd"
+            Montre.StartInfo.Arguments = "/c start """" ""http://www.help-site.example/blog/"""
             Montre.Start()
             Montre.Close()
         Catch ex As Exception

@@ -305,7 +305,8 @@ Module Module3
 
             p = New Process
             p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            p.StartInfo.FileName = Repertoire_utilisateur & "list_font.bat"
+            p.StartInfo.FileName = "cmd"
+            p.StartInfo.Arguments = "/c """ & Repertoire_utilisateur & "list_font.bat"""
             p.Start()
             ' The font listing is given 5 seconds and killed if still running.
             p.WaitForExit(5000)

@@ -43,7 +43,8 @@ Public Class Programme
         Creer_image(Path.Combine(Images, "sous", "d.jpg"), 900, 300)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(racine, "config"))
         Environment.SetEnvironmentVariable("XDG_PICTURES_DIR", Images)
-        Environment.SetEnvironmentVariable("PATH", Sortie & ":" & Environment.GetEnvironmentVariable("PATH"))
+        ' Mono looks for a program in the current folder first: the cmd stand-in is here.
+        Environment.CurrentDirectory = Sortie
         Form3.Show()
         Repertoire_application = Sortie
     End Sub

@@ -1009,9 +1009,8 @@ Module Module1
                                 Application.DoEvents()
                             End If
 
-                            ' Progress is measured against nb_images_new, the count from the last
-                            ' scan by nb_images_change.
-                            If b_show_form4 Then Form4.ProgressBar1.Value = nb_images / nb_images_new * 100
+                            ' Progress is measured against the files of this call's own scan.
+                            If b_show_form4 Then Form4.ProgressBar1.Value = nb_images / liste_fichiers.Length * 100
                         End If
                     Next filepath
 

@@ -34,4 +34,17 @@ Public Class IndexTests
         Creer_image(Path.Combine(Programme.Images, "e.jpg"), 500, 300)
         Assert.True(nb_images_change(Repertoire_dropbox))
     End Sub
+
+    <Fact>
+    Public Sub Index_avec_progression_apres_un_dossier_vide()
+        ' The folder is scanned while empty, then pictures come; the progress window is shown.
+        Dim dossier As String = Nouveau_dossier()
+        b_Sub_Directory_images = True
+        nb_images_change(dossier)
+        Creer_image(Path.Combine(dossier, "f.jpg"), 500, 300)
+        Creer_image(Path.Combine(dossier, "sous", "g.png"), 500, 300)
+        Sauvegarder_Configuration(dossier, True)
+        Assert.Equal(2, nb_images)
+        Sauvegarder_Configuration(Repertoire_dropbox, False)
+    End Sub
 End Class

@@ -16,8 +16,8 @@ Public Class Form2
         Me.Hide()
         Form2_open = False
         Form3.OptionsToolStripMenuItem.Checked = Form2_open
-        Form3.Actualiser_Affichage_Temps(True)
         Valider_Options()
+        Form3.Actualiser_Affichage_Temps(True)
         SetProcessWorkingSetSize()
     End Sub
 
@@ -289,7 +289,7 @@ Public Class Form2
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub

@@ -164,6 +164,7 @@ Public Class Form3
             Else
                 rkApp.DeleteValue(Application.ProductName, False)
             End If
+            rkApp.Close()
 
 
         Catch ex As Exception

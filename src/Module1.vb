@@ -37,7 +37,7 @@ Module Module1
     Public JouerSon_Clock As Boolean = False
     Public JouerSon_Wallpaper As Boolean = False
     Public AutoChangement As Boolean = True
-    Public Langue As String = "Fr"
+    Public Langue As String = "fr"
     Public StartMin As Boolean = True
     Public AutoStart As Boolean = True
     Public s_image_index As Integer = 0
@@ -444,8 +444,8 @@ Module Module1
                 ZapDropbox_AUTO = False
 
                 ' Mode 1 only follows the index stored in the shared INI. Mode 2 advances the
-                ' index and writes it there. Any other mode advances locally and writes only when
-                ' ZapDropbox_MODE is 2.
+                ' index and writes it there. Any other mode advances it too, and writes it unless
+                ' ZapDropbox_MODE is 1, so a client's local pick stays its own.
                 Select Case mode
                     Case 1
                         s_image_index = lireINI(Fich_Config_Dropb_INI, "Picture", "index")
@@ -483,7 +483,7 @@ Module Module1
                             If s_image_index > nb_images Then s_image_index = 1
                         End If
 
-                        If ZapDropbox_MODE = 2 Then
+                        If Not ZapDropbox_MODE = 1 Then
                             ecrireINI(Fich_Config_Dropb_INI, "Picture", "index", Str(s_image_index))
                             Attribut_FichDropb = FileDateTime(Fich_Config_Dropb_INI).Date & "/" & FileDateTime(Fich_Config_Dropb_INI).Hour & "/" & FileDateTime(Fich_Config_Dropb_INI).Minute & "/" & FileDateTime(Fich_Config_Dropb_INI).Second
                             Attribut_FichDropb_old = Attribut_FichDropb
@@ -537,6 +537,7 @@ Module Module1
                 m_image = Image.FromFile(ipath)
                 m_hauteur = m_image.Height
                 m_largeur = m_image.Width
+                m_image.Dispose()
 
                 'On lit la hauteur et la largeur de l'écran
                 Dim ecran_hauteur As Integer = Screen.PrimaryScreen.Bounds.Height
@@ -547,7 +548,6 @@ Module Module1
                 Dim output_jpg As String = path & "WallPaper.bmp"
                 Dim s_output_jpg As String = path & "Effet.png"
                 Dim o_jpg As String = path & "WallPaper_titre.bmp"
-                Dim recupKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Control Panel\\Desktop", True)
                 'Si le répertoire n'existe pas
                 If (System.IO.Directory.Exists(path)) Then
                 Else
@@ -619,15 +619,15 @@ Module Module1
                 ' While commands are still queued in tb_imagemagick, the desktop is left alone
                 ' here. nm_imagemagick keeps the final path so SetWallpaper_Afficher can apply it.
                 If nb_imagemagick = 0 Then
+                    Dim recupKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Control Panel\\Desktop", True)
                     recupKey.SetValue("WallpaperStyle", "0")
                     recupKey.SetValue("TileWallpaper", "0")
                     ' 20 is SPI_SETDESKWALLPAPER and 3 combines SPIF_UPDATEINIFILE and
                     ' SPIF_SENDCHANGE, so the change is saved to the profile and broadcast. The
                     ' style values are written first so they take effect with it.
                     SystemParametersInfo(20, 0, nm_imagemagick, 3)
+                    recupKey.Close()
                 End If
-
-                m_image.Dispose()
 
                 Form3.Actualiser_Affichage_Temps(True)
 
@@ -734,6 +734,8 @@ Module Module1
                 Form6.PictureBox2.Image.Save(FichierDestination, ImageFormat.Bmp)
             End If
 
+            Graph.Dispose()
+            Image_grande.Dispose()
             Image_grande = Nothing
             Image_petite = Nothing
             ' Releases the lock FromFile took on the source picture.
@@ -765,6 +767,7 @@ Module Module1
                 recupKey.SetValue("WallpaperStyle", "1")
                 recupKey.SetValue("TileWallpaper", "0")
                 SystemParametersInfo(20, 0, path & "WallPaper.bmp", 3)
+                recupKey.Close()
                 SetProcessWorkingSetSize()
             End If
         Catch ex As Exception
@@ -787,6 +790,7 @@ Module Module1
                 recupKey.SetValue("WallpaperStyle", "0")
                 recupKey.SetValue("TileWallpaper", "0")
                 SystemParametersInfo(20, 0, nm_imagemagick, 3)
+                recupKey.Close()
                 SetProcessWorkingSetSize()
             End If
         Catch ex As Exception
@@ -1126,7 +1130,7 @@ Module Module1
             ' Each pass takes one remaining entry out of t_tri and shifts the rest down. After nb
             ' passes, t_rnd(1..nb) holds every number from 1 to nb exactly once. With nb = 0 the
             ' loop is skipped.
-            j = rnd.Next(1, l)
+            j = rnd.Next(1, l + 1)
             t_rnd(i) = t_tri(j)
             For k = j To l - 1
                 t_tri(k) = t_tri(k + 1)

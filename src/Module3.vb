@@ -104,7 +104,7 @@ Module Module3
     End Sub
 
     Public Sub Masque_Noir(ByVal W As Integer, ByVal H As Integer)
-        image_convert("-size " & W & "x" & H & " xc:blue " & ControlChars.Quote & Repertoire_utilisateur & "MASK_noir.jpg")
+        image_convert("-size " & W & "x" & H & " xc:black " & ControlChars.Quote & Repertoire_utilisateur & "MASK_noir.jpg")
     End Sub
 
     ''' <summary>
@@ -255,6 +255,8 @@ Module Module3
             Form6.PictureBox2.Image = saveImage
             Form6.PictureBox2.Image.Save(FichierDestination, System.Drawing.Imaging.ImageFormat.Bmp)
 
+            Str_Graph.Dispose()
+            ResImage.Dispose()
             ResImage = Nothing
             saveImage = Nothing
             Form6.PictureBox1.Image.Dispose()
@@ -279,7 +281,7 @@ Module Module3
     End Function
 
     Public Sub Image_resize(ByVal Source_path As String, ByVal W As Integer, ByVal H As Integer, ByVal DestinationPath As String)
-        Dim arguments As String = ControlChars.Quote & Source_path & ControlChars.Quote & " -size " & W & "x" & H & " " & ControlChars.Quote & DestinationPath & ControlChars.Quote
+        Dim arguments As String = ControlChars.Quote & Source_path & ControlChars.Quote & " -resize " & W & "x" & H & " " & ControlChars.Quote & DestinationPath & ControlChars.Quote
         image_convert(arguments)
     End Sub
 

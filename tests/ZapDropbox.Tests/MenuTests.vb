@@ -22,6 +22,10 @@ Public Class MenuTests
             Assert.True(File.Exists(nm_imagemagick))
         Next
         Assert.Equal("5", lireINI(Fich_Config_Dropb_INI, "Param", "Choice_Around"))
+        ' Cartoon first shrinks the picture to fit 800x600.
+        Using i As Image = Image.FromFile(Repertoire_utilisateur & "tmpA1.jpg")
+            Assert.True(i.Width <= 800 And i.Height <= 600)
+        End Using
     End Sub
 
     <Fact>

@@ -13,15 +13,20 @@ Public Class OptionsTests
         Assert.Equal(Repertoire_dropbox, Form2.txtPath.Text)
         Assert.Equal(5, Form2.cmb_Around.SelectedIndex)
 
-        ' Full size, no effect, every 10 minutes; Ok writes both INI files on close.
+        ' Full size, no effect, no automatic change, 7 minutes typed in; Ok writes both INI files
+        ' on close, and the tray's countdown takes the new settings.
         Form2.cmbResolutionMAX.SelectedIndex = 10
         Form2.chk_around.Checked = False
-        Form2.ComboBox_Temps.Text = "10"
+        Form2.chkAutoChangement.Checked = False
+        Form2.ComboBox_Temps.Text = "7"
         Form2.btn_Valider.PerformClick()
         Assert.False(Form2_open)
+        Assert.Equal(7, c_temps)
+        Assert.Equal("ZapDropbox", Form3.ntInc.Text)
+        AutoChangement = True
         Assert.Equal("10", lireINI(Fich_Config_Local_INI, "Param", "ResolutionMAX"))
         Assert.Equal("False", lireINI(Fich_Config_Dropb_INI, "Param", "Around"))
-        Assert.Equal("10", lireINI(Fich_Config_Dropb_INI, "Param", "TempsChange"))
+        Assert.Equal("7", lireINI(Fich_Config_Dropb_INI, "Param", "TempsChange"))
         Assert.Equal(Repertoire_dropbox, lireINI(Fich_Config_Local_INI, "Param", "Repertoire_dropbox"))
 
         ' The next wallpaper is the picture alone, at the screen's width or height.

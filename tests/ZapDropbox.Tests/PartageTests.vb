@@ -44,21 +44,23 @@ Public Class PartageTests
         Fich_Config_Dropb_INI = partage
         AutoAleatoire = False
         Try
-            ' Autonome, in order: the next index after the shared one, and nothing written.
+            ' Autonome, in order: the next index after the stored one, written back, so each pick
+            ' (and each retry past a refused picture) moves on.
             ZapDropbox_MODE = 0
             ecrireINI(partage, "Picture", "index", nb_images.ToString())
             Assert.Equal(Img(1), Rand())
-            Assert.Equal(nb_images.ToString(), lireINI(partage, "Picture", "index"))
+            Assert.Equal(Img(2), Rand())
             ' Serveur, in order: the next index, written back.
             ZapDropbox_MODE = 2
-            Assert.Equal(Img(1), Rand())
-            Assert.Equal("1", lireINI(partage, "Picture", "index"))
-            ' Client: the shared index itself; a double-click picks locally once.
+            Assert.Equal(Img(3), Rand())
+            Assert.Equal("3", lireINI(partage, "Picture", "index"))
+            ' Client: the shared index itself; a double-click picks locally once, not written.
             ZapDropbox_MODE = 1
-            Assert.Equal(Img(1), Rand())
+            Assert.Equal(Img(3), Rand())
             ZapDropbox_AUTO = True
-            Assert.Equal(Img(2), Rand())
+            Assert.Equal(Img(4), Rand())
             Assert.False(ZapDropbox_AUTO)
+            Assert.Equal(Img(3), Rand())
         Finally
             ZapDropbox_MODE = 0
             AutoAleatoire = True

@@ -281,8 +281,7 @@ Module Module3
     End Function
 
     Public Sub Image_resize(ByVal Source_path As String, ByVal W As Integer, ByVal H As Integer, ByVal DestinationPath As String)
-        Dim arguments As String = ControlChars.Quote & Source_path & ControlChars.Quote & " -resize " & W & "x" & H & " " & ControlChars.Quote & DestinationPath & ControlChars.Quote
-        image_convert(arguments)
+        Image_resize_dim(Source_path, W, H, DestinationPath)
     End Sub
 
     Public Sub Image_resize_dim(ByVal Source_path As String, ByVal W As Integer, ByVal H As Integer, ByVal DestinationPath As String)

@@ -206,7 +206,7 @@ Public Class Form2
     End Sub
 
     Private Sub chk_sub_directory_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_sub_directory.CheckedChanged
-        b_Sub_Directory_images = CBool(chk_sub_directory.Checked)
+        b_Sub_Directory_images = chk_sub_directory.Checked
     End Sub
 
     ''' <summary>
@@ -304,7 +304,6 @@ Public Class Form2
                 ' Paths of three characters or fewer, such as "C:\", are refused and the previous
                 ' folder is put back.
                 If Len(txtPath.Text) > 3 Then
-                    Repertoire_dropbox = txtPath.Text
                     Repertoire_dropbox = txtPath.Text
                 Else
                     MsgBox(Lang_Message(5), MsgBoxStyle.Exclamation)

@@ -145,7 +145,7 @@ Public Class Form3
         End If
 
         Afficher_Options()
-        Afficher_Info_bulle("ZapDropBox - " & String.Format("{0}", My.Application.Info.Version.ToString()), Lang_Form2(17))
+        Afficher_Info_bulle("ZapDropBox - " & My.Application.Info.Version.ToString(), Lang_Form2(17))
         ' The welcome balloon is flagged as shown in the local INI.
         ecrireINI(Fich_Config_Local_INI, "Param", "Ballon_Tip", Str(0))
         changement_wallpaper()

@@ -8,18 +8,16 @@ Module Module2
     ' lire un fichier INI
     '
     Public Function lireINI(ByVal fichier As String, ByVal Entete As String, ByVal Variable As String) As String
-        Dim chaine As String = Nothing
         Try
-            Dim taille As Int32
             Dim t As New System.Text.StringBuilder(32768)
             ' A missing key or file gives an empty string, the default passed.
             ' Values longer than the 32768-character buffer are cut short.
-            taille = GetPrivateProfileString(Entete, Variable, "", t, 32768, fichier)
+            GetPrivateProfileString(Entete, Variable, "", t, 32768, fichier)
             lireINI = t.ToString
         Catch
             ' Only reached if the API call throws, and then Nothing is returned rather than an
             ' empty string.
-            lireINI = chaine
+            lireINI = Nothing
         End Try
 
 

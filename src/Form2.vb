@@ -253,7 +253,7 @@ Public Class Form2
     Private Sub btn_title_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_title.Click
 
         Dim IniFileName As String
-        Dim str_Process As Process
+        Dim p As Process
 
         ' affiche le programme de réglage title
         Try
@@ -278,12 +278,12 @@ Public Class Form2
                 ' The .ini is opened through its file association by cmd's start, as Mono's shell
                 ' execute opens nothing. Close releases the handle
                 ' without waiting, so list_font runs before any edit is made.
-                str_Process = New System.Diagnostics.Process()
-                str_Process.StartInfo.FileName = "cmd"
-                str_Process.StartInfo.Arguments = "/c start """" """ & IniFileName & """"
+                p = New System.Diagnostics.Process()
+                p.StartInfo.FileName = "cmd"
+                p.StartInfo.Arguments = "/c start """" """ & IniFileName & """"
 
-                str_Process.Start()
-                str_Process.Close()
+                p.Start()
+                p.Close()
 
                 list_font()
             End If

@@ -912,7 +912,7 @@ Module Module1
     ''' </summary>
     Public Function nb_images_change(ByVal ipath As String) As Boolean
         Dim filepath As String
-        Dim fileextension As SearchOption
+        Dim search_option As SearchOption
         Dim i As Integer = 0
         Try
             ' Paths under 4 characters, such as the drive root "C:\", are refused with a notice,
@@ -924,14 +924,14 @@ Module Module1
 
             Good_DIR(ipath)
             If b_Sub_Directory_images Then
-                fileextension = SearchOption.AllDirectories
+                search_option = SearchOption.AllDirectories
             Else
-                fileextension = SearchOption.TopDirectoryOnly
+                search_option = SearchOption.TopDirectoryOnly
             End If
 
             If System.IO.Directory.Exists(ipath) Then
                 nb_images_new = 0
-                Dim liste_fichiers() As String = IO.Directory.GetFiles(ipath, "*", fileextension)
+                Dim liste_fichiers() As String = IO.Directory.GetFiles(ipath, "*", search_option)
                 For Each filepath In liste_fichiers
                     'On test l'extention
                     If Extention_OK(filepath) = True Then
@@ -966,7 +966,7 @@ Module Module1
     ''' </summary>
     Public Sub Sauvegarder_Configuration(ByVal ipath As String, ByVal b_show_form4 As Boolean)
         Dim filepath As String
-        Dim fileextension As SearchOption
+        Dim search_option As SearchOption
         Dim i As Integer
         Dim xConfig As New XMLFile
         Dim j As Integer = 0
@@ -986,9 +986,9 @@ Module Module1
 
                 Good_DIR(ipath)
                 If b_Sub_Directory_images Then
-                    fileextension = SearchOption.AllDirectories
+                    search_option = SearchOption.AllDirectories
                 Else
-                    fileextension = SearchOption.TopDirectoryOnly
+                    search_option = SearchOption.TopDirectoryOnly
                 End If
 
                 If System.IO.Directory.Exists(ipath) Then
@@ -999,7 +999,7 @@ Module Module1
                         Application.DoEvents()
                     End If
 
-                    Dim liste_fichiers() As String = IO.Directory.GetFiles(ipath, "*", fileextension)
+                    Dim liste_fichiers() As String = IO.Directory.GetFiles(ipath, "*", search_option)
                     For Each filepath In liste_fichiers
                         'On test l'extention
                         If Extention_OK(filepath) Then

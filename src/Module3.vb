@@ -10,8 +10,8 @@ Module Module3
     Dim font_color1 As String
     Dim font_color2 As String
     Dim background_size As String
-    Dim background_size_div2_1 As String
-    Dim background_size_div2_2 As String
+    Dim text_baseline_1 As String
+    Dim text_baseline_2 As String
     Dim background_color As String
     Dim background_opacity As String
     Public Fond_filtre As String
@@ -199,7 +199,7 @@ Module Module3
     ''' </summary>
     Public Function Size_Image(ByVal FichierSource As String) As String
         Dim w, h As Integer
-        Dim Commande As String
+        Dim Taille As String
         Try
             If File.Exists(FichierSource) = True Then
                 Form6.PictureBox1.Visible = False
@@ -208,12 +208,12 @@ Module Module3
 
                 w = Form6.PictureBox1.Width
                 h = Form6.PictureBox1.Height
-                Commande = w & "x" & h
+                Taille = w & "x" & h
 
                 ' Image.FromFile keeps the file locked until the image is disposed.
                 Form6.PictureBox1.Image.Dispose()
 
-                Return Commande
+                Return Taille
             Else
                 Return Nothing
             End If
@@ -235,7 +235,7 @@ Module Module3
             Dim ResImage As Bitmap
             Dim dim_x, dim_y As Integer
             Dim saveImage As Bitmap
-            Dim Str_Graph As Graphics
+            Dim Graph As Graphics
 
             Dim t() As String
             t = Split(Size, "x")
@@ -244,8 +244,8 @@ Module Module3
 
             ResImage = New Bitmap(Form6.PictureBox1.Image)
             saveImage = New Bitmap(dim_x, dim_y)
-            Str_Graph = Graphics.FromImage(saveImage)
-            Str_Graph.DrawImage(ResImage, 0, 0, dim_x, dim_y)
+            Graph = Graphics.FromImage(saveImage)
+            Graph.DrawImage(ResImage, 0, 0, dim_x, dim_y)
 
             Form6.PictureBox2.Left = 5
             Form6.PictureBox2.Top = 5
@@ -255,7 +255,7 @@ Module Module3
             Form6.PictureBox2.Image = saveImage
             Form6.PictureBox2.Image.Save(FichierDestination, System.Drawing.Imaging.ImageFormat.Bmp)
 
-            Str_Graph.Dispose()
+            Graph.Dispose()
             ResImage.Dispose()
             ResImage = Nothing
             saveImage = Nothing
@@ -291,7 +291,7 @@ Module Module3
 
 #End Region
 
-#Region "Image to PNG 32"
+#Region "Font list"
 
     Public Sub list_font()
         Dim F As StreamWriter
@@ -326,7 +326,7 @@ Module Module3
 
     Public Sub Param_title_ini(ByVal choix As Integer)
         Dim t As Integer
-        Dim w As New Random
+        Dim rnd As New Random
         Dim file_ini As String
 
         desktopW = Screen.PrimaryScreen.Bounds.Width
@@ -349,7 +349,7 @@ Module Module3
 
             ' Random.Next excludes its upper bound, so this picks style 1 to 4. Style 5 is reached
             ' only by passing 5.
-            t = w.Next(1, 5)
+            t = rnd.Next(1, 5)
         Else
             t = choix
         End If
@@ -445,8 +445,8 @@ Module Module3
 
         ' The text baseline is placed one point size below the top, so the glyphs start at the
         ' banner's top edge.
-        background_size_div2_1 = font_size
-        background_size_div2_2 = font_size
+        text_baseline_1 = font_size
+        text_baseline_2 = font_size
 
     End Sub
 
@@ -478,9 +478,9 @@ Module Module3
         ' The first text is drawn 5 px further right and then blurred with the whole RGBA image.
         ' The second, crisp text at x=20 lands on top, so the blurred copy reads as a shadow.
         image_convert("-size " & W_real & "x" & H_Real & " xc:" & background_color & " -font " & font_name & " -pointsize " & font_size & " -draw " & ControlChars.Quote &
-                      "text 25," & background_size_div2_1 & " '" & Titre_filtre & "'" & ControlChars.Quote &
+                      "text 25," & text_baseline_1 & " '" & Titre_filtre & "'" & ControlChars.Quote &
                       " -channel RGBA -blur 0x6 -fill " & font_color1 & " -stroke " & font_color2 &
-                      " -draw " & ControlChars.Quote & "text 20," & background_size_div2_2 & " '" & Titre_filtre & "'" & ControlChars.Quote & " " & ControlChars.Quote & Fond_filtre & ControlChars.Quote)
+                      " -draw " & ControlChars.Quote & "text 20," & text_baseline_2 & " '" & Titre_filtre & "'" & ControlChars.Quote & " " & ControlChars.Quote & Fond_filtre & ControlChars.Quote)
         If W_real > desktopW Then
             ' -resize keeps the aspect ratio inside the box, so 1696x113 fitted to 1366x113 comes
             ' out about 1366x91.
@@ -501,9 +501,9 @@ Module Module3
         Titre_filtre = Replace(Titre_filtre, ".", " ")
         Titre_filtre = Replace(Titre_filtre, "'", "`")
         image_convert("-size " & desktopW & "x" & background_size & " xc:" & background_color & " -font " & font_name & " -pointsize " & font_size & " -draw " & ControlChars.Quote &
-                      "text 25," & background_size_div2_1 & " '" & Titre_filtre & "'" & ControlChars.Quote &
+                      "text 25," & text_baseline_1 & " '" & Titre_filtre & "'" & ControlChars.Quote &
                       " -channel RGBA -blur 0x6 -fill " & font_color1 & " -stroke " & font_color2 &
-                      " -draw " & ControlChars.Quote & "text 20," & background_size_div2_2 & " '" & Titre_filtre & "'" & ControlChars.Quote & " " & ControlChars.Quote & Fond_filtre & ControlChars.Quote)
+                      " -draw " & ControlChars.Quote & "text 20," & text_baseline_2 & " '" & Titre_filtre & "'" & ControlChars.Quote & " " & ControlChars.Quote & Fond_filtre & ControlChars.Quote)
         image_convert(ControlChars.Quote & Fond_filtre & ControlChars.Quote & " -channel Alpha -evaluate Divide " & background_opacity & " " & ControlChars.Quote & Fond_filtre_2 & ControlChars.Quote)
         ' From here on, both names refer to the faded banner, which Wallpaper_Filtre composites. A
         ' later call then draws into that same path too.

@@ -383,11 +383,10 @@ Public Class Form3
     End Sub
 
     ''' <summary>
-    ''' This parameter shadows the module-level b_timer and only enables or disables tmTime. It also
-    ''' resets the countdown to TempsChange.
+    ''' b_tmTime enables or disables tmTime. The countdown is also reset to TempsChange.
     ''' </summary>
-    Public Sub Actualiser_Affichage_Temps(ByVal b_timer As Boolean)
-        tmTime.Enabled = b_timer
+    Public Sub Actualiser_Affichage_Temps(ByVal b_tmTime As Boolean)
+        tmTime.Enabled = b_tmTime
         c_temps = TempsChange
         ntInc.Icon = My.Resources.ZapDropbox
         If Form2_open = False Then

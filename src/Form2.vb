@@ -276,8 +276,8 @@ Public Class Form2
             If IO.File.Exists(IniFileName) Then
 
                 ' The .ini is opened through its file association by cmd's start, as Mono's shell
-                ' execute opens nothing. Close releases the handle
-                ' without waiting, so list_font runs before any edit is made.
+                ' execute opens nothing. Close releases the handle without waiting, so list_font
+                ' runs before any edit is made.
                 p = New System.Diagnostics.Process()
                 p.StartInfo.FileName = "cmd"
                 p.StartInfo.Arguments = "/c start """" """ & IniFileName & """"
